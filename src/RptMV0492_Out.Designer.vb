@@ -47,7 +47,7 @@ Partial Public Class RptMV0492_Out
     Private lblFRKUBN As DataDynamics.ActiveReports.Label
 	
 	Public Sub InitializeReport()
-		Me.LoadLayout(Me.GetType, "MV0492.RptMV0491_Out.rpx")
+		Me.LoadLayout(Me.GetType, "MV0492.RptMV0492_Out.rpx")
 		Me.PageHeader = Me.Sections("PageHeader")
 		Me.Detail = Me.Sections("Detail")
 		Me.PageFooter = Me.Sections("PageFooter")
