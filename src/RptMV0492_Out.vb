@@ -13,7 +13,7 @@ Public Class RptMV0492_Out
     ''' </summary>
     Private mintDataMax As Integer = gudtIDOTZ.Length
 
-    Private Sub RptMt0713_Out_DataInitialize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.DataInitialize
+    Private Sub RptMV0492_Out_DataInitialize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.DataInitialize
         '初期設定
 
         If gintIniTotalPage = 1 Then
@@ -63,7 +63,7 @@ Public Class RptMV0492_Out
 
     End Sub
 
-    Private Sub RptMt0713_Out2_FetchData(ByVal sender As Object, ByVal eArgs As DataDynamics.ActiveReports.ActiveReport.FetchEventArgs) Handles Me.FetchData
+    Private Sub RptMV0492_Out_FetchData(ByVal sender As Object, ByVal eArgs As DataDynamics.ActiveReports.ActiveReport.FetchEventArgs) Handles Me.FetchData
 
         If mintI > mintDataMax - 1 Then
             eArgs.EOF = True
