@@ -70,12 +70,9 @@ Public Class RptMV0492_Out
             Exit Sub
         End If
 
-        Dim j As Integer
-        j = mintI
-
         ' Index 0 is never printed, and rows with mintERR = 0 stay fetched but hidden, so the loop
         ' still advances.
-        If mintI = 0 Or gudtIDOTZ(j).mintERR = 0 Then
+        If mintI = 0 Or gudtIDOTZ(mintI).mintERR = 0 Then
             Me.Detail.Visible = False
         Else
 
@@ -88,11 +85,11 @@ Public Class RptMV0492_Out
             ' Shows the array index, not the printed count, so numbers skip where rows are hidden.
             Me.Fields("LINE").Value = Format(mintI, "#0")
             ' An eight-digit integer such as 12345678 prints as "1234/56/78".
-            Me.Fields("SDATE").Value = Format(gudtIDOTZ(j).mintSDATE, "0000/00/00")
-            Me.Fields("TENPO").Value = Format(gudtIDOTZ(j).mintTENPO, "#0")
+            Me.Fields("SDATE").Value = Format(gudtIDOTZ(mintI).mintSDATE, "0000/00/00")
+            Me.Fields("TENPO").Value = Format(gudtIDOTZ(mintI).mintTENPO, "#0")
 
             ' Any other code sets nothing, so KUBN keeps whatever value it last held.
-            Select Case gudtIDOTZ(j).mintKUBN
+            Select Case gudtIDOTZ(mintI).mintKUBN
                 Case 1
                     Me.Fields("KUBN").Value = "移動出"
                 Case 2
@@ -109,20 +106,20 @@ Public Class RptMV0492_Out
                     Me.Fields("KUBN").Value = "経費振替"
             End Select
 
-            Me.Fields("DENP").Value = Format(gudtIDOTZ(j).mintDENP, "#0")
-            Me.Fields("GYO").Value = Format(gudtIDOTZ(j).mintGYO, "#0")
-            Me.Fields("JAN").Value = Format(gudtIDOTZ(j).mlngJAN, "#0")
+            Me.Fields("DENP").Value = Format(gudtIDOTZ(mintI).mintDENP, "#0")
+            Me.Fields("GYO").Value = Format(gudtIDOTZ(mintI).mintGYO, "#0")
+            Me.Fields("JAN").Value = Format(gudtIDOTZ(mintI).mlngJAN, "#0")
 
             ' 9 means an unprocessed error; every other nonzero value is reported as a processing
             ' error.
-            If gudtIDOTZ(j).mintERR = 9 Then
+            If gudtIDOTZ(mintI).mintERR = 9 Then
                 Me.Fields("ERRTYPE").Value = "未処理エラー"
             Else
                 Me.Fields("ERRTYPE").Value = "処理エラー"
             End If
 
-            Me.Fields("ERR").Value = gudtIDOTZ(j).mstrErr
-            Me.Fields("FRKUBN").Value = gudtIDOTZ(j).mintFRKUBN
+            Me.Fields("ERR").Value = gudtIDOTZ(mintI).mstrErr
+            Me.Fields("FRKUBN").Value = gudtIDOTZ(mintI).mintFRKUBN
 
         End If
 
